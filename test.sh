@@ -11,7 +11,7 @@ dotnet build stubs/launcher/host/Host.vbproj -nologo -o stubs/launcher/bin
 gcc -shared -fPIC -O2 -o stubs/launcher/bin/libshell32.so stubs/launcher/shfileop.c
 
 # The programs
-# (001_Project: the lead adds its build line here)
+dotnet build 001_Project/src/Project.vbproj -nologo
 dotnet build 002_Project/src/Project.vbproj -nologo
 
 # The tests. The launcher's run with their own empty HOME, so its registry (~/.mono/registry)

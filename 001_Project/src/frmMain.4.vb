@@ -585,6 +585,7 @@ Partial Public Class frmMain
             pr_data_count = 1
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
             PrintDocument1.DocumentName = job_name
+            PrintDocument1.PrintController = New PrintControllerWithStatusDialog(New System.Drawing.Printing.StandardPrintController) ' プレビューが残した制御を戻す
             PrintDocument1.Print()
         End If
 
@@ -843,7 +844,7 @@ Partial Public Class frmMain
             Else
                 .LabelBase0.Text = "埋込み型"
                 ' Scaled by 0.01 for display: 250 shows as 2.50.
-                .LabelBase8.Text = Format(0.01 * datf11(35), "#####0.00")
+                .LabelBase8.Text = Format(0.01 * datf11(34), "#####0.00")
                 .LabelBase9.Text = Format(opt(13), "#####0")
                 If dati2(4) = 0 Then
                     .LabelBase10.Text = "中柱"
