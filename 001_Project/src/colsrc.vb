@@ -1945,7 +1945,7 @@ Module ColSRC
                             If (ud(j) = 0) Then
                                 col_rma(wk1(j, 0), wk1(j, 1), wk1(j, 2), fst(1) * fa(j), fs(1), wk1(j, 3), maxq - resf(j, 9), bn1, bn2, bn3, bmu)
                             Else
-                                col_rma_en(wk1(j, 1), wk1(j, 2), fst(0) * fa(j), fs(0), wk1(j, 3), maxq - resf(j, 9), bn1, bn2, bn3, qdv, bmu)
+                                col_rma_en(wk1(j, 1), wk1(j, 2), fst(1) * fa(j), fs(1), wk1(j, 3), maxq - resf(j, 9), bn1, bn2, bn3, qdv, bmu)
                             End If
 
                             resf(j, 20 + i) = bmu
@@ -2023,13 +2023,13 @@ Module ColSRC
 
                         If (-resf(xyn, 9) < maxq And maxq < resf(xyn, 9)) Then
 
-                            resf(xyn, 35 + i) = bmu
+                            resf(j, 35 + i) = bmu
 
                         ElseIf (resf(xyn, 9) < maxq And maxq < resf(xyn, 9) + resf(xyn, 19)) Then
                             If (ud(xyn) = 0) Then
                                 col_rma(wk1(xyn, 0), wk1(xyn, 1), wk1(xyn, 2), fst(1) * fa(xyn), fs(1), wk1(xyn, 3), maxq - resf(xyn, 9), bn1, bn2, bn3, bmu)
                             Else
-                                col_rma_en(wk1(xyn, 1), wk1(xyn, 2), fst(0) * fa(xyn), fs(0), wk1(xyn, 3), maxq - resf(xyn, 9), bn1, bn2, bn3, qdv, bmu)
+                                col_rma_en(wk1(xyn, 1), wk1(xyn, 2), fst(1) * fa(xyn), fs(1), wk1(xyn, 3), maxq - resf(xyn, 9), bn1, bn2, bn3, qdv, bmu)
                             End If
                             resf(j, 35 + i) = bmu
 
@@ -3570,7 +3570,7 @@ Module ColSRC
 
     End Sub
 
-    Private Sub col_rna_en(ByVal d As Single, ByVal dt As Single, ByVal fc As Single, ByVal ft As Single, ByVal pg As Single, ByRef bn1 As Single, ByVal bn2 As Single, ByVal bn3 As Single, ByRef rnc As Single, ByRef rnt As Single, ByRef ttb As Single)
+    Private Sub col_rna_en(ByVal d As Single, ByVal dt As Single, ByVal fc As Single, ByVal ft As Single, ByVal pg As Single, ByRef bn1 As Single, ByRef bn2 As Single, ByRef bn3 As Single, ByRef rnc As Single, ByRef rnt As Single, ByRef ttb As Single)
         Dim qx As Single
         Dim n As Single = get_n(con_use)
         Dim ND2, qe As Single
@@ -3703,7 +3703,7 @@ Module ColSRC
 
         For i = page1 To counter
 
-            n3 = col_ref(datf11, datf12, datf2, dati11, dati12, dati2, opt, resf1, resf2, ud, title, kei_mat, i)
+            n3 = col_ref(datf11, datf12, datf2, dati11, dati12, dati2, opt, resf1, resf2, ud, title, kei_mat, i, 1)
 
             If (n3 > 0) Then
 
