@@ -10,6 +10,17 @@ Module Host
         If String.IsNullOrEmpty(strLog) Then
             strLog = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "launcher-stubs.log")
         End If
-        File.AppendAllText(strLog, String.Join(" ", Environment.GetCommandLineArgs()) & vbLf)
+        ' Several stand-ins may end at once and Mono's append seeks to the end rather than writing
+        ' there, so lines overwrite each other: a lock file, made only while absent, keeps them whole.
+        For i As Integer = 1 To 1000
+            Try
+                Using New FileStream(strLog & ".lock", FileMode.CreateNew, FileAccess.Write, FileShare.None, 1, FileOptions.DeleteOnClose)
+                    File.AppendAllText(strLog, String.Join(" ", Environment.GetCommandLineArgs()) & vbLf)
+                End Using
+                Exit For
+            Catch ex As IOException
+                Threading.Thread.Sleep(10)
+            End Try
+        Next
     End Sub
 End Module
