@@ -4,18 +4,17 @@
 #   ./start-colsrc.sh          batch check (calc_stat 0) into a new work file, then the results
 #                              window on it (calc_stat 1), which removes the work file at close
 #   ./start-colsrc.sh 2 | 3    the debug starts: c:\temp\exp_col024.txt / a new c:\temp\col2.wrk,
-#                              laid out under ./c:/temp of the folder it is started from
+#                              files of those very names in the folder it is started from
 # A window needs $DISPLAY (xvfb-run -a ./start-colsrc.sh where there is none); 印刷 needs a
 # printer (the PDF printer that .ci/run sets up).
 set -e
 root=$(cd "$(dirname "$0")" && pwd)
 exe=$root/001_Project/src/bin/Debug/net48/Project.exe
 stubs=$root/stubs/colsrc
-export MONO_IOMAP=all
+unset MONO_IOMAP
 case "${1:-}" in
 2|3)
-    mkdir -p "c:/temp"
-    cp "$stubs/exp_col.txt" "c:/temp/exp_col024.txt"
+    cp "$stubs/exp_col.txt" 'c:\temp\exp_col024.txt'
     exec mono "$exe" "$1" ;;
 *)
     wrk=$(mktemp -u --suffix=.wrk)

@@ -164,7 +164,7 @@ Module ColEnv
             sjis.GetBytes(Left(title, n)).CopyTo(b, 0)
             FilePut(1, b, pos)
         Else
-            FileGet(1, b, pos)
+            FileSystem.FileGet(1, b, pos)
             title = sjis.GetString(b).TrimEnd()
         End If
     End Sub

@@ -266,7 +266,8 @@ Partial Public Class frmMain
         frm_act = 1
         cboBar1.SelectedIndex = opt(6)
         cboBar2.SelectedIndex = opt(7)
-        cboTitle.SelectedIndex = current - 1
+        ' A new, empty work file (calc_stat 3) has no title to select.
+        If cboTitle.Items.Count >= current Then cboTitle.SelectedIndex = current - 1
         frm_act = 0
 
         '鉄骨情報表示

@@ -49,7 +49,7 @@ Public Module Col
         Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args.Select(Function(a) """" & a & """")))
         psi.UseShellExecute = False
         psi.WorkingDirectory = dir
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables.Remove("MONO_IOMAP")
         Return Process.Start(psi)
     End Function
 
@@ -92,18 +92,20 @@ Public Class ColSrcJobs
     End Sub
 
     <Fact>
-    Sub C3_DebugStartImportsTheFixedExportFile()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(Path.Combine(dir, "c:", "temp"))
-        File.Copy(Path.Combine(Stubs, "exp_col.txt"), Path.Combine(dir, "c:", "temp", "exp_col024.txt"))
-        Dim p As Process = StartProgram(dir, "2")
-        Try
-            Threading.Thread.Sleep(5000)
-            Assert.False(p.HasExited)
-            Assert.Equal(5 * DATA_BYTE, New FileInfo(Path.Combine(dir, "c:", "temp", "col2.wrk")).Length)
-        Finally
-            If Not p.HasExited Then p.Kill()
-        End Try
+    Sub C3_DebugStartsImportTheFixedExportFileOrOpenANewWorkFile()
+        ' c:\temp\… are files of those very names in the folder the program is started from.
+        For Each stat As String In {"2", "3"}
+            Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+            File.Copy(Path.Combine(Stubs, "exp_col.txt"), Path.Combine(dir, "c:\temp\exp_col024.txt"))
+            Dim p As Process = StartProgram(dir, stat)
+            Try
+                Threading.Thread.Sleep(5000)
+                Assert.False(p.HasExited)
+                Assert.Equal(If(stat = "2", 5 * DATA_BYTE, 0), New FileInfo(Path.Combine(dir, "c:\temp\col2.wrk")).Length)
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        Next
     End Sub
 
     <Fact>
