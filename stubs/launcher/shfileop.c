@@ -67,6 +67,12 @@ static int copy_file(const char *from, const char *to)
     return ret;
 }
 
+/* rename, or across file systems copy and remove; 0 on success */
+static int move_file(const char *from, const char *to)
+{
+    return rename(from, to) != 0 && (copy_file(from, to) != 0 || unlink(from) != 0);
+}
+
 static int mkdirs(const char *dir)
 {
     char tmp[4096];
@@ -102,8 +108,7 @@ static int to_trash(const char *path)
     if (!f) return 1;
     fprintf(f, "[Trash Info]\nPath=%s\nDeletionDate=%s\n", path, date);
     fclose(f);
-    if (rename(path, dst) == 0) return 0;
-    if (copy_file(path, dst) == 0 && unlink(path) == 0) return 0;
+    if (move_file(path, dst) == 0) return 0;
     unlink(inf);
     return 1;
 }
@@ -133,7 +138,7 @@ int SHFileOperation(SHFILEOPSTRUCT *op)
         if (op->wFunc == FO_COPY)
             ret |= copy_file(src, dst);
         else if (op->wFunc == FO_MOVE)
-            ret |= rename(src, dst) != 0 && (copy_file(src, dst) != 0 || unlink(src) != 0);
+            ret |= move_file(src, dst);
         else
             return 1;
     }
