@@ -141,7 +141,7 @@ Module ColEnv
     End Function
 
     Public Function float_to_str(ByVal value As Single, ByVal decimals As Integer) As String
-        If decimals <= 0 Then Return Format(value, "0")
+        If decimals <= 0 Then Return CStr(value) ' 0: 値のまま (6.5 は "6.5"、600 は "600")
         Return Format(value, "0." & New String("0"c, decimals))
     End Function
 

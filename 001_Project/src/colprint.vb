@@ -129,7 +129,7 @@ Module ColPrint
     ''' その桁数で 0 と表される値 (四捨五入して 0) は "" (印刷・表示しない)。
     ''' </summary>
     Private Sub num_out(ByVal value As Single, ByRef text As String, ByVal a As Integer, ByVal b As Integer)
-        text = float_to_str(value, b)
+        text = If(b > 0, float_to_str(value, b), Format(value, "0"))
         If Val(text) = 0 Then
             text = ""
         Else

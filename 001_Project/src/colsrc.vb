@@ -1564,7 +1564,7 @@ Module ColSRC
 
         For j = 0 To 1
             If ud(j) >= 0 Then
-                If resf(j, 22) > 1.0 Then err_index(1) += 1
+                If resf(j, 22) > 1.0 Then err_index(0) += 1
                 If (resf(j, 25) > 1.0) Then err_index(1) += 1
             End If
         Next j

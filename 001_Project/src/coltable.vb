@@ -55,10 +55,11 @@ Module ColTable
     End Function
 
     ''' <summary>
-    ''' コンクリートの許容せん断応力度: 長期 min(Fc/30, 5 + Fc/100)、短期はその 1.5 倍 (con_use = Fc × 10)。
+    ''' コンクリートの許容せん断応力度: 長期 min(Fc/30, 5 + Fc/100)、SI の値 (unit_si と unit_conv が
+    ''' ともに 1) では min(Fc/30, 4.9 + Fc/100)、短期はその 1.5 倍 (con_use = Fc × 10)。
     ''' </summary>
     Public Sub con_fs(ByRef fst As Single())
-        fst(0) = Math.Min(con_use / 30.0F, 5.0F + con_use / 100.0F)
+        fst(0) = Math.Min(con_use / 30.0F, If(unit_si = 1 And unit_conv = 1, 4.9F, 5.0F) + con_use / 100.0F)
         fst(1) = 1.5F * fst(0)
     End Sub
 

@@ -605,6 +605,7 @@ Partial Public Class frmMain
         pr_page_count = 1
         pr_data_count = 1
         PrintDocument1.DocumentName = job_name
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
 
         Form1.PrintPreviewControl1.Document = PrintDocument1
         If Form1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -652,6 +653,7 @@ Partial Public Class frmMain
             If ng_count = 0 Then
                 MsgBox("NG部材はありません", MsgBoxStyle.Information, job_name)
                 cboMode.SelectedIndex = 0
+                col_ref(datf11, datf12, datf2, dati11, dati12, dati2, opt, resf1, resf2, ud, title, kei_mat, current, 0)
                 Exit Sub
             End If
 
@@ -799,6 +801,13 @@ Partial Public Class frmMain
                 e.HasMorePages = False
                 Exit Sub
             End If
+        End If
+        ' A printer's page is drawn in 1/100 inch given explicitly as points scaled by 0.72, the
+        ' same as Display; under Mono only then do text and lines agree. The scale is set, not
+        ' multiplied, as Mono hands the same Graphics to each page. The preview keeps its own.
+        If Not PrintDocument1.PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
         End If
 
         ' col_180 draws one page and returns 0 when no data is left; any other value requests

@@ -116,6 +116,9 @@ Public Class ColSrcJobs
         ' 1C1 の帯筋を高強度筋 (hi_bar の 1 行目 = 帯筋径 11) にする
         Dim lines() As String = File.ReadAllLines(Path.Combine(Stubs, "exp_col.txt"))
         lines(6) = lines(6).Replace(" 5 0 5 5 ", " 5 11 5 5 ")
+        ' 積雪時の力 (柱頭・柱脚) の MLx を曲げの不足になるほど大きく
+        lines(11) = "200 200 8 5 4 50 60 30 50 55 28 0 0 0 0"
+        lines(12) = lines(11)
         File.WriteAllLines(exp, lines.Take(4 + 11))
         Dim ratio As Func(Of String(), Single) =
             Function(a)
@@ -133,6 +136,8 @@ Public Class ColSrcJobs
         ' 積雪時は短期の曲げの検定比 (resf 23) を求めない
         Assert.NotEqual(0!, ratio({ini}))
         Assert.Equal(0!, ratio({snow}))
+        ' 積雪時も曲げの不足は err_index(0) (警告は「曲げ耐力が不足」)、せん断は足りる
+        Assert.True(err_index(0) > 0 And err_index(1) = 0)
     End Sub
 
     <Fact>
@@ -180,15 +185,19 @@ Public Class ColSrcJobs
             f.cboMode.SelectedIndex = 0
             Assert.Equal(5, f.cboTitle.Items.Count)
         End Using
-        ' NG 部材がなければメッセージを出して全部材に戻る
+        ' NG 部材がなければメッセージを出して全部材に戻り、次の移動で表示中の部材 (1C1) を保存する
         Dim passing As String = Path.GetTempFileName()
-        File.WriteAllLines(passing, File.ReadAllLines(Path.Combine(Stubs, "exp_col.txt")).Take(4 + 11))
+        File.WriteAllLines(passing, File.ReadAllLines(Path.Combine(Stubs, "exp_col.txt")).Take(4 + 4 * 11))
         OpenImported(passing)
         Using f As New frmMain
             f.Show()
             Assert.Equal({"NG部材はありません"}, Dialogs(Sub() f.cboMode.SelectedIndex = 1))
             Assert.Equal(0, f.cboMode.SelectedIndex)
             Assert.Equal(0, mode)
+            Click(f, f.btnNext)
+            Click(f, f.btnBefore)
+            Assert.Equal("1 / 4", f.LabelCurData.Text)
+            Assert.False(f.LinkShowBase.Enabled)
         End Using
     End Sub
 
@@ -222,13 +231,20 @@ Public Class ColSrcJobs
                                                s.btnOk.PerformClick()
                                                If s.DialogResult <> DialogResult.OK Then s.Close()
                                            End Sub
-            entry = "500*250*10*20"
+            entry = "500*250*6.5*20"
             Dialogs(Sub() f.btnSection.PerformClick(), enter)
-            Assert.Equal("H-500x250x10x20", f.LabelSteel0.Text)
+            Assert.Equal("H-500x250x6.5x20", f.LabelSteel0.Text)
+            ' 開き直した画面は値のままを示し、そのままの OK は何も変えない
+            Dialogs(Sub() f.btnSection.PerformClick(), Sub(d)
+                                                          entry = CType(d, frmSection).txtShape0.Text
+                                                          CType(d, frmSection).btnOk.PerformClick()
+                                                      End Sub)
+            Assert.Equal("500*250*6.5*20", entry)
+            Assert.Equal("H-500x250x6.5x20", f.LabelSteel1.Text)
             For Each bad As String In {"", "500*250"}
                 entry = bad
                 Assert.Contains("断面寸法の入力に誤りがあります", Dialogs(Sub() f.btnSection.PerformClick(), enter))
-                Assert.Equal("H-500x250x10x20", f.LabelSteel1.Text)
+                Assert.Equal("H-500x250x6.5x20", f.LabelSteel1.Text)
             Next
         End Using
     End Sub

@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
+Imports System.Linq
 
 ''' <summary>
 ''' 印刷 (C9, C10): col_180 のページ送りと、報告書・結果画面の数値の書式。
@@ -59,6 +60,62 @@ Public Class PrintTests
             Assert.Equal(0, pr_xn * pr_yn)
             Assert.False(e.HasMorePages)
             Assert.Equal(0, pr_page_count)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub C9_PrintsEveryRowAndPageNumberToThePrinter()
+        ' プリンタは PDF プリンタ (.ci/run): 印刷した報告書は ~/PDF に PDF になる
+        Dim pdf As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Directory.CreateDirectory(pdf)
+        Dim before() As String = Directory.GetFiles(pdf)
+        OpenImported()
+        Using f As New frmMain
+            f.Show()
+            Dialogs(Sub() Priv(f, "print_begin"), Sub(d) d.AcceptButton.PerformClick())
+        End Using
+        Dim made() As String = {}
+        For i As Integer = 1 To 120
+            made = Directory.GetFiles(pdf).Except(before).ToArray()
+            If made.Length > 0 AndAlso New FileInfo(made(0)).Length > 0 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(1000)
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-bbox """ & made.Single() & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim pages = p.StandardOutput.ReadToEnd().Split({"<page "}, StringSplitOptions.None).Skip(1).Select(
+            Function(pg) System.Text.RegularExpressions.Regex.Matches(pg, "xMin=""([\d.]+)"" yMin=""([\d.]+)""[^>]*>([^<]*)<").Cast(Of System.Text.RegularExpressions.Match)().Select(
+                Function(m) (Text:=m.Groups(3).Value, X:=Math.Round(CDbl(m.Groups(1).Value)), Y:=Math.Round(CDbl(m.Groups(2).Value)))).ToList()).ToList()
+        ' 1 ページに 2 部材で 3 ページ。どのページも 1 ページ目と同じ配置で、ページ番号 "- n -" と
+        ' 各部材の最後の行 (rQd) まで
+        Dim number = Function(n As Integer) pages(n - 1).First(Function(w) w.Text = CStr(n))
+        Dim rqd = Function(n As Integer) pages(n - 1).Where(Function(w) w.Text = "rQd").Select(Function(w) w.Y)
+        Assert.Equal(3, pages.Count)
+        Assert.Equal(2, rqd(1).Count())
+        For n As Integer = 1 To 3
+            Assert.Equal((number(1).X, number(1).Y), (number(n).X, number(n).Y))
+            Assert.Equal(rqd(1).Take(If(n < 3, 2, 1)), rqd(n))
+        Next
+    End Sub
+
+    <Fact>
+    Sub C10_PreviewAfterAPrintShowsThePagesAndPrintsNothing()
+        OpenImported()
+        Using f As New frmMain
+            f.Show()
+            Dim preview As New List(Of Boolean)
+            AddHandler f.PrintDocument1.PrintPage, Sub(s, e) preview.Add(f.PrintDocument1.PrintController.IsPreview)
+            ' 印刷 (print_begin) が文書に残す制御
+            f.PrintDocument1.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController)
+            ' 2 度目のプレビューも
+            For n As Integer = 1 To 2
+                Dialogs(Sub() Priv(f, "preview_begin"), Sub(d)
+                                                            Do Until preview.Count = 3 * n
+                                                                Application.DoEvents()
+                                                            Loop
+                                                            d.Close()
+                                                        End Sub)
+            Next
+            Assert.Equal(Enumerable.Repeat(True, 6), preview)
         End Using
     End Sub
 
