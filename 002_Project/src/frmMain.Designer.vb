@@ -181,18 +181,17 @@ Partial Class frmMain
         '
         'LinkBldEditW
         '
+        Me.LinkBldEditW.AutoSize = True
         Me.LinkBldEditW.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkBldEditW.ImageIndex = 15
         Me.LinkBldEditW.ImageList = Me.ImgTool
         Me.LinkBldEditW.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkBldEditW.Location = New System.Drawing.Point(16, 32)
         Me.LinkBldEditW.Name = "LinkBldEditW"
-        Me.LinkBldEditW.Padding = New System.Windows.Forms.Padding(24, 0, 0, 0)
         Me.LinkBldEditW.Size = New System.Drawing.Size(292, 36)
         Me.LinkBldEditW.TabIndex = 0
         Me.LinkBldEditW.TabStop = True
         Me.LinkBldEditW.Text = "Building Editor/W Ver.1.0 （壁式構造版）を起動する"
-        Me.LinkBldEditW.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'ImgTool
         '
@@ -273,63 +272,59 @@ Partial Class frmMain
         '
         'LinkE2C
         '
+        Me.LinkE2C.AutoSize = True
         Me.LinkE2C.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkE2C.ImageIndex = 17
         Me.LinkE2C.ImageList = Me.ImgTool
         Me.LinkE2C.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkE2C.Location = New System.Drawing.Point(16, 60)
         Me.LinkE2C.Name = "LinkE2C"
-        Me.LinkE2C.Padding = New System.Windows.Forms.Padding(24, 0, 0, 0)
         Me.LinkE2C.Size = New System.Drawing.Size(200, 36)
         Me.LinkE2C.TabIndex = 12
         Me.LinkE2C.TabStop = True
         Me.LinkE2C.Text = "EditorToChart (E2C)　を起動する"
-        Me.LinkE2C.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'LinkChartCnv
         '
+        Me.LinkChartCnv.AutoSize = True
         Me.LinkChartCnv.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkChartCnv.ImageIndex = 2
         Me.LinkChartCnv.ImageList = Me.ImgTool
         Me.LinkChartCnv.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkChartCnv.Location = New System.Drawing.Point(16, 116)
         Me.LinkChartCnv.Name = "LinkChartCnv"
-        Me.LinkChartCnv.Padding = New System.Windows.Forms.Padding(24, 0, 0, 0)
         Me.LinkChartCnv.Size = New System.Drawing.Size(300, 36)
         Me.LinkChartCnv.TabIndex = 2
         Me.LinkChartCnv.TabStop = True
         Me.LinkChartCnv.Text = "Building Editor のデータを「チャート」のデータに変換する"
-        Me.LinkChartCnv.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'LinkBldXml
         '
+        Me.LinkBldXml.AutoSize = True
         Me.LinkBldXml.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkBldXml.ImageIndex = 1
         Me.LinkBldXml.ImageList = Me.ImgTool
         Me.LinkBldXml.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkBldXml.Location = New System.Drawing.Point(16, 88)
         Me.LinkBldXml.Name = "LinkBldXml"
-        Me.LinkBldXml.Padding = New System.Windows.Forms.Padding(24, 0, 0, 0)
         Me.LinkBldXml.Size = New System.Drawing.Size(276, 36)
         Me.LinkBldXml.TabIndex = 1
         Me.LinkBldXml.TabStop = True
         Me.LinkBldXml.Text = "Building Editor のデータを XML 文書に変換する"
-        Me.LinkBldXml.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'LinkBldEdit
         '
+        Me.LinkBldEdit.AutoSize = True
         Me.LinkBldEdit.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkBldEdit.ImageIndex = 0
         Me.LinkBldEdit.ImageList = Me.ImgTool
         Me.LinkBldEdit.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkBldEdit.Location = New System.Drawing.Point(16, 4)
         Me.LinkBldEdit.Name = "LinkBldEdit"
-        Me.LinkBldEdit.Padding = New System.Windows.Forms.Padding(24, 0, 0, 0)
         Me.LinkBldEdit.Size = New System.Drawing.Size(172, 36)
         Me.LinkBldEdit.TabIndex = 0
         Me.LinkBldEdit.TabStop = True
         Me.LinkBldEdit.Text = "Building Editor を起動する"
-        Me.LinkBldEdit.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TabPageEx
         '
@@ -365,7 +360,6 @@ Partial Class frmMain
         Me.LinkRefreshEx.TabIndex = 4
         Me.LinkRefreshEx.TabStop = True
         Me.LinkRefreshEx.Text = "リストの更新"
-        Me.LinkRefreshEx.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkViewOpt
         '
@@ -379,7 +373,6 @@ Partial Class frmMain
         Me.LinkViewOpt.TabIndex = 5
         Me.LinkViewOpt.TabStop = True
         Me.LinkViewOpt.Text = "表示設定"
-        Me.LinkViewOpt.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkUpperFolder
         '
@@ -393,7 +386,6 @@ Partial Class frmMain
         Me.LinkUpperFolder.TabIndex = 3
         Me.LinkUpperFolder.TabStop = True
         Me.LinkUpperFolder.Text = "一つ上のフォルダ"
-        Me.LinkUpperFolder.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkNewFolder
         '
@@ -407,7 +399,6 @@ Partial Class frmMain
         Me.LinkNewFolder.TabIndex = 2
         Me.LinkNewFolder.TabStop = True
         Me.LinkNewFolder.Text = "フォルダの変更"
-        Me.LinkNewFolder.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LabelExDir
         '
@@ -552,7 +543,6 @@ Partial Class frmMain
         Me.LinkOpenS.TabIndex = 3
         Me.LinkOpenS.TabStop = True
         Me.LinkOpenS.Text = "S造建物のデータを開く"
-        Me.LinkOpenS.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkOpenRC
         '
@@ -566,7 +556,6 @@ Partial Class frmMain
         Me.LinkOpenRC.TabIndex = 2
         Me.LinkOpenRC.TabStop = True
         Me.LinkOpenRC.Text = "RC造建物のデータを開く"
-        Me.LinkOpenRC.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkDocRC
         '
@@ -580,7 +569,6 @@ Partial Class frmMain
         Me.LinkDocRC.TabIndex = 0
         Me.LinkDocRC.TabStop = True
         Me.LinkDocRC.Text = "RC造建物の構造計算書を見る （PDF）"
-        Me.LinkDocRC.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkDocS
         '
@@ -594,7 +582,6 @@ Partial Class frmMain
         Me.LinkDocS.TabIndex = 1
         Me.LinkDocS.TabStop = True
         Me.LinkDocS.Text = "S造建物の構造計算書を見る （PDF）"
-        Me.LinkDocS.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'GroupBox2
         '
@@ -618,7 +605,6 @@ Partial Class frmMain
         Me.LinkTutrial.TabIndex = 0
         Me.LinkTutrial.TabStop = True
         Me.LinkTutrial.Text = "例題の説明書を見る （PDF）"
-        Me.LinkTutrial.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'TabPageInfo
         '
@@ -710,7 +696,6 @@ Partial Class frmMain
         Me.LinkNintei.TabIndex = 0
         Me.LinkNintei.TabStop = True
         Me.LinkNintei.Text = "大臣認定書を見る"
-        Me.LinkNintei.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkHyoka
         '
@@ -724,7 +709,6 @@ Partial Class frmMain
         Me.LinkHyoka.TabIndex = 1
         Me.LinkHyoka.TabStop = True
         Me.LinkHyoka.Text = "性能評価書を見る"
-        Me.LinkHyoka.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'GroupBox5
         '
@@ -749,7 +733,6 @@ Partial Class frmMain
         Me.LinkHistory.TabIndex = 13
         Me.LinkHistory.TabStop = True
         Me.LinkHistory.Text = "更新履歴を見る"
-        Me.LinkHistory.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkInfo
         '
@@ -763,7 +746,6 @@ Partial Class frmMain
         Me.LinkInfo.TabIndex = 12
         Me.LinkInfo.TabStop = True
         Me.LinkInfo.Text = "補足説明を見る"
-        Me.LinkInfo.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'GroupBox4
         '
@@ -787,7 +769,6 @@ Partial Class frmMain
         Me.LinkManual1.TabIndex = 18
         Me.LinkManual1.TabStop = True
         Me.LinkManual1.Text = "マニュアルを見る （PDF） "
-        Me.LinkManual1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'Label4
         '
@@ -823,7 +804,6 @@ Partial Class frmMain
         Me.LinkUpdate.TabIndex = 1
         Me.LinkUpdate.TabStop = True
         Me.LinkUpdate.Text = "プログラムの更新"
-        Me.LinkUpdate.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'FolderBrowserDialog1
         '
@@ -841,7 +821,6 @@ Partial Class frmMain
         Me.LinkHelp.TabIndex = 2
         Me.LinkHelp.TabStop = True
         Me.LinkHelp.Text = "ヘルプ"
-        Me.LinkHelp.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'LinkClose
         '

@@ -553,7 +553,7 @@ Public Class frmMain
         Else
             'フォルダの場合
             'フォルダを開く
-            strExDir = strExDir & PATH_CHAR & strName
+            strExDir = Path.Combine(strExDir, strName)
             SearchFiles()
         End If
 

@@ -3,7 +3,8 @@
    Does FO_MOVE, FO_COPY and FO_DELETE on the null-separated pFrom/pTo lists; a delete
    with FOF_ALLOWUNDO goes to the user's trash (~/.local/share/Trash/files + info).
    The lists come as UTF-16 (as the Windows call takes them) and are turned into UTF-8 paths,
-   with '\' turned into '/'. Returns 0 on success, 1 on any failure. */
+   with '\' turned into '/'. A copy or move of a file onto itself is refused and leaves it as it
+   was. Returns 0 on success, 1 on any failure. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -117,7 +118,7 @@ int SHFileOperation(SHFILEOPSTRUCT *op)
 {
     const uint16_t *from = op->pFrom, *to = op->pTo, *next;
     char src[4096], dst[4096], dir[4096];
-    struct stat st;
+    struct stat st, st2;
     int ret = 0;
 
     while (from && *from) {
@@ -135,7 +136,10 @@ int SHFileOperation(SHFILEOPSTRUCT *op)
             snprintf(dst, sizeof dst, "%s/%s", dir, base_name(src));
         else
             snprintf(dst, sizeof dst, "%s", dir);
-        if (op->wFunc == FO_COPY)
+        /* shell32 never copies or moves a file onto itself */
+        if (stat(src, &st) == 0 && stat(dst, &st2) == 0 && st.st_dev == st2.st_dev && st.st_ino == st2.st_ino)
+            ret = 1;
+        else if (op->wFunc == FO_COPY)
             ret |= copy_file(src, dst);
         else if (op->wFunc == FO_MOVE)
             ret |= move_file(src, dst);

@@ -70,22 +70,6 @@ Public Class LauncherJobTests
         End Using
     End Sub
 
-    ' Mono 6.8 (Debian) finds xdg-open on PATH for Process.Start of a document or URL but never
-    ' runs it (no fork is made): documents then throw and URLs give the program's own message.
-    <Fact(Skip:="Mono 6.8 does not run the desktop opener (xdg-open) for Process.Start of documents and URLs")>
-    Public Sub L3_OpensDocumentsAndWebPages()
-        Using t As New Launcher
-            t.Open("Path1", t.App)
-            For Each link In {"LinkInfo", "LinkTutrial", "LinkHistory", "LinkManual1", "LinkDocRC", "LinkDocS"}
-                t.Click(link)
-            Next
-            Dim lines = t.Lines(6)
-            For Each expected In {"About.htm", "Tutrial.pdf", "history.htm", "manual/be511.pdf", "sample_rc.pdf", "sample_s.pdf"}
-                Assert.Contains(lines, Function(l) l.StartsWith("xdg-open") AndAlso l.Contains(expected))
-            Next
-        End Using
-    End Sub
-
     <Fact>
     Public Sub L3_MissingDocumentsGiveTheirMessages()
         Using t As New Launcher
@@ -220,6 +204,18 @@ Public Class LauncherJobTests
             t.Click("LinkDelete")
             Assert.Equal({"コピー先とコピー元が同じになっています", "移動先と移動元が同じになっています"}, t.Messages)
             Assert.True(Directory.Exists(Path.Combine(t.Data, "sub")) And File.Exists(Path.Combine(t.Data, "a.ble")))
+            ' A subfolder opened from the list is the same folder as the one the dialog gives
+            Dim inSub = Path.Combine(t.Data, "sub", "s.ble")
+            File.WriteAllText(inSub, "s")
+            t.SelectNames("sub")
+            t.Click("LinkRun")
+            t.Messages.Clear()
+            For Each link In {"LinkCopy", "LinkMove"}
+                t.SelectNames("s")
+                t.Click(link, t.Pick(Path.Combine(t.Data, "sub")))
+            Next
+            Assert.Equal({"コピー先とコピー元が同じになっています", "移動先と移動元が同じになっています"}, t.Messages)
+            Assert.Equal("s", File.ReadAllText(inSub))
         End Using
     End Sub
 
