@@ -109,7 +109,8 @@ Public Class PrintTests
             ' 2 度目のプレビューも
             For n As Integer = 1 To 2
                 Dialogs(Sub() Priv(f, "preview_begin"), Sub(d)
-                                                            Do Until preview.Count = 3 * n
+                                                            Dim until As Date = Now.AddSeconds(60)
+                                                            Do Until preview.Count >= 3 * n OrElse Now > until
                                                                 Application.DoEvents()
                                                             Loop
                                                             d.Close()
