@@ -888,6 +888,10 @@ Module ColSRC
         Else
             i = col_150_snow(datf11, datf2, dati11, dati2, resf1, opt, ud, kei_mat, maxmq)
         End If
+        If (i = 0) Then
+            col_150 = 0
+            Exit Function
+        End If
         If (snow_case = 0) Then
             If (opt(LOAD_IND) <> 1) Then
                 i = col_150_gen(datf12, datf2, dati12, dati2, resf2, opt, ud, kei_mat, maxmq, 1, sqd)
@@ -3058,7 +3062,11 @@ Module ColSRC
 
         wkk(0) = 1950
         If (bar_use_s > LOAD_IND) Then
-            wkk(1) = 10.0 * hi_bar_data(bar_use_s - LOAD_IND, 3)
+            If (unit_si = 0 Or unit_conv = 0) Then
+                wkk(1) = hi_bar_data(bar_use_s - LOAD_IND, 3)
+            Else
+                wkk(1) = 10.0 * hi_bar_data(bar_use_s - LOAD_IND, 3)
+            End If
         Else
             If (unit_si = 0 Or unit_conv = 0) Then
                 wkk(1) = 3000
@@ -3170,7 +3178,7 @@ Module ColSRC
             rmy = rm
         ElseIf (nd < n_bal - nt_b / 2.0) Then
             wn = nd - (n_bal - nt_b)
-            rm = col_getx(m_r, -nt_b, m_r + m_bal, n_bal - nt_b, wn)
+            rm = col_getx(0.0, 0.0, m_b, nt_b / 2.0, wn)
             rm = rm + m_r + m_bal
             rmy = m_r + m_bal
             smy = rm - rmy
@@ -3186,15 +3194,15 @@ Module ColSRC
             rmy = m_r + m_bal
             smy = rm - rmy
         ElseIf (nd < nc_p + n_bal) Then
-            eta = m_b + m_r + m_bal
+            eta = m_b
             wp = nc_p + n_bal - nt_b / 2.0
             wn = nd - wp
-            rm = col_getx(eta, wp, eta - m_b, wp + nt_b / 2.0, wn)
+            rm = col_getx(eta, 0.0, 0.0, nt_b / 2.0, wn)
             rm = rm + m_r + m_bal
             rmy = m_r + m_bal
             smy = rm - rmy
         ElseIf (nd < nc_c + nc_p) Then
-            wn = nd - (nc_c + nc_p)
+            wn = nd - nc_p
             col_rna_base(b, d, bb, bd, fc, bn1, bn2)
             col_rma_base(b, d, bb, bd, fc, bn1, bn2, nc_c, wn, rm)
             rm = rm + m_r
@@ -3202,7 +3210,7 @@ Module ColSRC
         ElseIf (nd < nc_c + nc_p + nt_r) Then
             eta = nc_p + nc_c
             wn = nd - eta
-            rm = col_getx(0.0, eta + nt_r, m_r, eta, wn)
+            rm = col_getx(0.0, nt_r, m_r, 0.0, wn)
             rmy = rm
         End If
 
@@ -3224,7 +3232,7 @@ Module ColSRC
         ElseIf (xn1 < x2) Then
             cn = xn1 * xn1 - ab * (xn1 - x1) * (xn1 - x1)
             cn = cn / (2.0 * xn1)
-            cm = xn1 * xn1 * (3.0 - 2.0 * xn1) - ab * (xn1 - x1) * (xn1 - x1) * (1.0 - 2.0 * xn1 + ad)
+            cm = xn1 * xn1 * (3.0 - 2.0 * xn1) - ab * (xn1 - x1) * (xn1 - x1) * (1.0 - 2.0 * xn1 + 2.0 * ad)
             cm = cm / (12.0 * xn1)
         Else
             cn = xn1 * xn1 - ab * ad * (2.0 * xn1 - 1.0)
@@ -3293,7 +3301,7 @@ Module ColSRC
                 qb = 2.0 * (ab * x1 - wn)
                 qc = -ab * x1 * x1
                 xn = (-qb + Math.Sqrt(qb * qb - 4.0 * qa * qc)) / (2.0 * qa)
-                rm = xn * xn * (3.0 - 2.0 * xn) - ab * (xn - x1) * (xn - x1) * (1.0 - 2.0 * xn + ad)
+                rm = xn * xn * (3.0 - 2.0 * xn) - ab * (xn - x1) * (xn - x1) * (1.0 - 2.0 * xn + 2.0 * ad)
                 rm = rm / (12.0 * xn)
             Else
                 qa = 1
@@ -3586,7 +3594,7 @@ Module ColSRC
         If (bb > 0) Then
             ttb = Math.Atan(rtda / bb)
         Else
-            ttb = Math.Atan(-rtda / bb) + PI / 2.0
+            ttb = PI - Math.Atan(-rtda / bb)
         End If
         qx = Math.Cos(ttb)
         qe = Math.Sin(ttb)
@@ -3757,9 +3765,9 @@ Module ColSRC
             qc = bar_m_c(kei_mat(opt(6)))
         Else
             If (bar_maru(6) <> 1) Then
-                qc = bar_m_c(4)
+                qc = bar_m_c(5)
             Else
-                qc = bar_m_c(3)
+                qc = bar_m_c(4)
             End If
         End If
         buf(1) = ", 主筋：" & qc
@@ -3768,9 +3776,9 @@ Module ColSRC
         ElseIf (bar_maru(4) = 0) Then
             qc = bar_m_c(kei_mat(opt(7)))
         ElseIf (bar_maru(6) < 2) Then
-            qc = bar_m_c(3)
-        Else
             qc = bar_m_c(4)
+        Else
+            qc = bar_m_c(5)
         End If
         buf(2) = ", HOOP：" & qc & " ）"
         pr_print1(g, ft1, 0, 37, buf(0) & buf(1) & buf(2))
@@ -4186,6 +4194,7 @@ Module ColSRC
         pr_line(g, 31 * chrx, 4 * line_h, 31 * chrx, (pr_yw - 1) * line_h, 0, 1)
         pr_line(g, 23 * chrx, 5 * line_h, 23 * chrx, (pr_yw - 1) * line_h, 0, 1)
         pr_line(g, 39 * chrx, 5 * line_h, 39 * chrx, (pr_yw - 1) * line_h, 0, 1)
+        ft1.Dispose()
 
     End Sub
     ''' <summary>

@@ -611,6 +611,7 @@ Partial Public Class frmMain
         If Form1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             print_begin()
         End If
+        Form1.Dispose()
 
 
     End Sub

@@ -215,6 +215,15 @@ Public Class ColSrcJobs
             f.btnCalc0.PerformClick()
             Assert.Equal("  0.53", f.lblResf16.Text)
             Assert.Equal(System.Drawing.Color.Black, f.lblResf16.ForeColor)
+            ' 円形柱 1C2 の柱頭だけを 8 本未満に: メッセージが出て、結果も記録もそのまま
+            f.cboTitle.SelectedIndex = 1
+            Dim shown As String = f.lblResf16.Text
+            f.txtDati0.Value = 6
+            f.txtDati3.Value = 6
+            Assert.Equal({"円形柱の最低鉄筋本数は8本です"}, Dialogs(Sub() f.btnCalc0.PerformClick()))
+            Assert.Equal(shown, f.lblResf16.Text)
+            Dialogs(Sub() Click(f, f.btnNext))
+            Assert.Equal("2 / 5", f.LabelCurData.Text)
         End Using
     End Sub
 

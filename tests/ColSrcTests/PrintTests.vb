@@ -69,11 +69,17 @@ Public Class PrintTests
         Dim pdf As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Directory.CreateDirectory(pdf)
         Dim before() As String = Directory.GetFiles(pdf)
-        OpenImported()
-        Using f As New frmMain
-            f.Show()
-            Dialogs(Sub() Priv(f, "print_begin"), Sub(d) d.AcceptButton.PerformClick())
-        End Using
+        ' 主筋と HOOP は丸鋼、bar_maru(6) = 1 で SR235
+        bar_maru(3) = 1 : bar_maru(4) = 1 : bar_maru(6) = 1
+        Try
+            OpenImported()
+            Using f As New frmMain
+                f.Show()
+                Dialogs(Sub() Priv(f, "print_begin"), Sub(d) d.AcceptButton.PerformClick())
+            End Using
+        Finally
+            bar_maru = New Integer(9) {}
+        End Try
         Dim made() As String = {}
         For i As Integer = 1 To 120
             made = Directory.GetFiles(pdf).Except(before).ToArray()
@@ -91,6 +97,8 @@ Public Class PrintTests
         Dim rqd = Function(n As Integer) pages(n - 1).Where(Function(w) w.Text = "rQd").Select(Function(w) w.Y)
         Assert.Equal(3, pages.Count)
         Assert.Equal(2, rqd(1).Count())
+        ' 見出しの材料名は検定に使った許容応力度のもの: 1 部材に主筋と HOOP の 2 つ
+        Assert.Equal(4, pages(0).Where(Function(w) w.Text.Contains("SR235")).Count())
         For n As Integer = 1 To 3
             Assert.Equal((number(1).X, number(1).Y), (number(n).X, number(n).Y))
             Assert.Equal(rqd(1).Take(If(n < 3, 2, 1)), rqd(n))

@@ -1,3 +1,5 @@
+Imports System.Linq
+
 ''' <summary>
 ''' 材料の表・許容応力度・単位 (coltable.vb) が col_150 の検定に入る規則。
 ''' 部材は col_import と同じ詰め方: 80×80 cm、H-600x300x12x25 (SS400) を X・Y に、主筋 D25 (SD345)
@@ -46,6 +48,20 @@ Public Class TableTests
 
     Private Sub Check()
         Assert.Equal(1, col_150(d1, d2, f2, i1, i2, i3, opt, r1, r2, ud, km))
+    End Sub
+
+    ''' <summary>
+    ''' stubs の部材 k (1 から) だけを、edit で行 (0 が 1 行目) を直して取り込み、d1 … に読む。
+    ''' </summary>
+    Private Sub LoadMember(k As Integer, Optional edit As Action(Of String()) = Nothing)
+        Dim lines() As String = File.ReadAllLines(Path.Combine(Stubs, "exp_col.txt"))
+        lines = lines.Take(4).Concat(lines.Skip(4 + 11 * (k - 1)).Take(11)).ToArray()
+        If edit IsNot Nothing Then edit(lines)
+        Dim exp As String = Path.GetTempFileName()
+        File.WriteAllLines(exp, lines)
+        OpenImported(exp)
+        import = 1
+        col_ref(d1, d2, f2, i1, i2, i3, opt, r1, r2, ud, "", km, 1, 1)
     End Sub
 
     ''' <summary>入力の力 (t, t·m) を kN, kN·m で入れ直す。</summary>
@@ -127,6 +143,15 @@ Public Class TableTests
         ' pw = 2 × 0.785 / 800、短期の RC せん断耐力 0.001 × 80 × 72.5 × 7/8 × (11.1 + 0.5 × 5900 × pw)
         Assert.Equal(0.0019625, r1(0, 29), 5)
         Assert.Equal(5.075 * (11.1 + 0.5 * 5900 * 0.0019625), r1(0, 32), 2)
+        ' 埋込み柱脚の側柱 (1C4 を X の側柱に): 柱脚の支圧を抑える帯筋の力も設定の許容応力度のまま。
+        ' D10 と同じ断面積 0.71、許容 3000 の行は D10 と同じ鉄骨の短期曲げ (抑えた値) を与える
+        LoadMember(4, Sub(l) l(14) = "1 1 0 1 1 0 1 0")
+        Check()
+        Dim m As Single = r2(0, 11)
+        hi_bar_data = New Single(1, 3) {{0, 0, 0, 0}, {11, 0.71, 0, 3000}}
+        opt(7) = LOAD_IND + 1
+        Check()
+        Assert.Equal(m, r2(0, 11))
     End Sub
 
     <Fact>
@@ -166,5 +191,37 @@ Public Class TableTests
             Assert.Equal(m(k), r1(0, 35))
         Next
         Assert.InRange(m(1) / m(0), 0.97, 1.03)
+        ' Fc60、丸鋼 SR235、小さな鉄骨 (H-200x100x5.5x8): 短期の釣合いの中立軸が中心を越える
+        ' (col_rna_en の bb < 0)。軸力を上げても RC の曲げは跳ばない
+        opt(4) = 0
+        bar_maru(3) = 1 : bar_maru(6) = 1
+        For j As Integer = 0 To 1
+            f2(j, 0) = 200 : f2(j, 1) = 100 : f2(j, 2) = 5.5 : f2(j, 3) = 8
+        Next
+        For Each d As Single() In {d1, d2}
+            d(30) = 60
+        Next
+        Dim last As Single = -1
+        For n As Integer = 0 To 1400 Step 10
+            d1(3) = n : d1(18) = n
+            Check()
+            If last >= 0 Then Assert.InRange(r1(0, 20) - last, -5, 5)
+            last = r1(0, 20)
+        Next
+    End Sub
+
+    <Fact>
+    Sub NonEmbeddedBaseMomentHasNoJumpAlongTheAxialForce()
+        ' 1C3 (露出柱脚): 柱脚の長期の曲げ耐力 = ML / 検定比。引張りから圧縮まで、ボルト・ベース
+        ' プレート・主筋とコンクリートの範囲が替わっても 1 t ごとの変化は小さい
+        LoadMember(3)
+        Dim last As Single = 0
+        For n As Integer = -400 To 700
+            d2(3) = n : d2(18) = n
+            Check()
+            Dim rm As Single = If(r2(0, 22) < 99, d2(5) / r2(0, 22), 0)
+            Assert.InRange(rm - last, -1, 1)
+            last = rm
+        Next
     End Sub
 End Class
