@@ -193,7 +193,7 @@ Public Class frmMain
                 'バージョン
                 verBE = FileVersionInfo.GetVersionInfo(strBEW1)
                 strVersion = "Ver." & verBE.FileMajorPart & "." & verBE.FileMinorPart
-                strVersion = strVersion & ".0" & verBE.FileBuildPart
+                strVersion = strVersion & If(verBE.FileBuildPart < 100, ".0", ".") & verBE.FileBuildPart
                 LabelVerBEW.Text = strVersion
             End If
         End If
@@ -474,7 +474,7 @@ Public Class frmMain
             ' the two must stay in step.
             itmX = New ListViewItem(strKind, nIdx - 1)
             ListViewEx.Items.Add(itmX)
-            itmX.SubItems.Add(Path.GetFileNameWithoutExtension(strExName(n)))
+            itmX.SubItems.Add(If(nIdx = FOLDER_INDEX, strExName(n), Path.GetFileNameWithoutExtension(strExName(n))))
             itmX.SubItems.Add(strTime)
         Next i
 
@@ -869,6 +869,7 @@ Public Class frmMain
                     ListViewEx.Items(nSel).SubItems(1).Text = strName
                 Catch ex As Exception
                     ShowWarning("ファイル名の変更に失敗しました")
+                    dlgName.Dispose()
                     Exit Sub
                 End Try
             End If

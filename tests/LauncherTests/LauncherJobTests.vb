@@ -142,6 +142,7 @@ Public Class LauncherJobTests
     <Fact>
     Public Sub L5_RunsBleInTheEditorBlwInBeWAndOpensFolders()
         Using t As New Launcher
+            Directory.CreateDirectory(Path.Combine(t.Data, "sub", "v1.2"))
             t.Open("Path1", t.App, "BEW1", t.App, "DefFolder", t.Data)
             t.SelectNames("a")
             t.Click("LinkRun")
@@ -153,6 +154,10 @@ Public Class LauncherJobTests
             t.SelectNames("sub")
             t.Click("LinkRun")
             Assert.EndsWith("sub", t.Ctl(Of Label)("LabelExDir").Text)
+            ' A folder name keeps its part after a dot
+            t.SelectNames("v1.2")
+            t.Click("LinkRun")
+            Assert.EndsWith("v1.2", t.Ctl(Of Label)("LabelExDir").Text)
             Assert.Empty(t.Messages)
         End Using
     End Sub
