@@ -262,7 +262,7 @@ Module ColSRC
         Dim fs_w As Single
         Dim qk() As Integer
         Dim chk, mat_s, rs, u, v As Int32
-        Dim optc(15) As Int32
+        Dim optc(Optmax) As Int32
         Dim qy(), qq() As Integer
         Dim resf1(1, Rn), resf2(1, Rn) As Single
         Dim b_ret As Int32

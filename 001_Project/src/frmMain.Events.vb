@@ -44,7 +44,7 @@ Partial Public Class frmMain
         LabelDatf(32) = LabelDatf32
         LabelDatf(33) = LabelDatf33
         Dim i As Integer
-        For i = 0 To 33
+        For i = 0 To MAX_DATF
             LabelDatf(i).Text = ""
         Next i
 
@@ -105,7 +105,7 @@ Partial Public Class frmMain
         lblResf(45) = lblResf45
         lblResf(46) = lblResf46
         lblResf(47) = lblResf47
-        For i = 0 To 47
+        For i = 0 To MAX_RESF
             lblResf(i).Text = ""
         Next i
 
@@ -357,11 +357,11 @@ Partial Public Class frmMain
 #Region "計算結果をフォームに反映"
 	Private Sub show_res()
 
-		Dim lstr(47) As String
-        Dim cW(47) As Integer
+		Dim lstr(MAX_RESF) As String
+        Dim cW(MAX_RESF) As Integer
 
         Dim i As Integer
-        For i = 0 To 47
+        For i = 0 To MAX_RESF
             lstr(i) = ""
             cW(i) = 0
         Next i
@@ -455,7 +455,7 @@ Partial Public Class frmMain
 
 
         ' Every label is recoloured each time, so a value that stops failing goes back to black.
-        For i = 0 To 47
+        For i = 0 To MAX_RESF
             lblResf(i).Text = lstr(i)
             If cW(i) = 0 Then
                 lblResf(i).ForeColor = System.Drawing.Color.Black

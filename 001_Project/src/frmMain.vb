@@ -6,11 +6,6 @@ Partial Public Class frmMain
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' WithEvents lets methods attach with Handles clauses. Assigning another control to one of
-    ''' these fields moves those handlers from the old control to the new one. Friend makes the
-    ''' fields visible across the whole assembly, not just this form.
-    ''' </summary>
     Friend WithEvents PanelTool1 As System.Windows.Forms.Panel
     Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
     Friend WithEvents btnPrint As System.Windows.Forms.ToolBarButton
@@ -130,61 +125,22 @@ Partial Public Class frmMain
     Friend WithEvents txtDati4 As System.Windows.Forms.NumericUpDown
     Friend WithEvents txtDati5 As System.Windows.Forms.NumericUpDown
 
-    ''' <summary>
-    ''' Dim at class level declares Private fields that keep their values between calls. datf11(44)
-    ''' and datf12(44) each hold 45 Singles, indexed 0 to 44, and share the same bounds.
-    ''' </summary>
-    Dim datf11(44) As Single
-    Dim datf12(44) As Single
-    ''' <summary>
-    ''' Two by eight: the first index runs 0 to 1 and the second 0 to 7, giving 16 Singles in all.
-    ''' </summary>
+    Dim datf11(Dn1max) As Single
+    Dim datf12(Dn1max) As Single
     Dim datf2(1, 7) As Single
-    ''' <summary>
-    ''' dati11 and dati12 each hold 14 Integers, indexed 0 to 13.
-    ''' </summary>
-    Dim dati11(13) As Integer
-    Dim dati12(13) As Integer
-    ''' <summary>
-    ''' Six Integers, indexed 0 to 5, and opt below holds 16, indexed 0 to 15.
-    ''' </summary>
+    Dim dati11(Sn1max) As Integer
+    Dim dati12(Sn1max) As Integer
     Dim dati2(5) As Integer
-    Dim opt(15) As Integer
-    ''' <summary>
-    ''' resf1 and resf2 are each two by forty, 80 Singles, with the first index 0 or 1 and the
-    ''' second 0 to 39.
-    ''' </summary>
-    Dim resf1(1, 39) As Single
-    Dim resf2(1, 39) As Single
-    ''' <summary>
-    ''' Two Integers, indexed 0 and 1.
-    ''' </summary>
+    Dim opt(Optmax) As Integer
+    Dim resf1(1, Rn) As Single
+    Dim resf2(1, Rn) As Single
     Dim ud(1) As Integer
-    ''' <summary>
-    ''' Eleven Integers, indexed 0 to 10.
-    ''' </summary>
     Dim kei_mat(10) As Integer
-    ''' <summary>
-    ''' Array bounds in Visual Basic are inclusive, and these match the highest numbered control
-    ''' declared above. lblResf(47) has 48 slots for lblResf0 through lblResf47, LabelDatf(33) has
-    ''' 34 for LabelDatf0 through LabelDatf33, and txtDati(7) has 8 for txtDati0 through txtDati7. A
-    ''' numbered control added past these suffixes needs its bound raised too, or indexing it throws
-    ''' IndexOutOfRangeException.
-    ''' </summary>
-    Dim lblResf(47) As Label
-    Dim LabelDatf(33) As Label
-    Dim txtDati(7) As NumericUpDown
-    ''' <summary>
-    ''' This starts as Nothing, not an empty string, until something assigns it. Concatenation with
-    ''' &amp; treats Nothing as empty, but calling a String method on it throws
-    ''' NullReferenceException.
-    ''' </summary>
+    Dim lblResf(MAX_RESF) As Label
+    Dim LabelDatf(MAX_DATF) As Label
+    Dim txtDati(MAX_DATI) As NumericUpDown
     Dim title As String
 
-    ''' <summary>
-    ''' The control fields are declared without New and start as Nothing, so any setup added here
-    ''' must come after InitializeComponent.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -192,14 +148,9 @@ Partial Public Class frmMain
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' components can be Nothing, so this test keeps Dispose from throwing. Only the disposing
-        ' path touches it, because when called from a finalizer (disposing False) other managed
-        ' objects may already be gone.
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
-        ' This runs on both paths and comes last, so the base Form still releases its own
-        ' resources when components is Nothing or disposing is False.
         MyBase.Dispose(disposing)
     End Sub
 End Class

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Read-only dialog; LabelBase0-11 are Friend, so code in this assembly can fill them.
+''' Read-only dialog; frmMain fills LabelBase0-11.
 ''' </summary>
 Public Class frmShowBase
 
