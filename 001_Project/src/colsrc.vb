@@ -31,8 +31,7 @@ Module ColSRC
     Public Const DATA_BYTE As Integer = 1250
 
     ''' <summary>
-    ''' Used as opt index of the base type, as resf slot 10, as the step between long- and
-    ''' short-term base blocks, and as the bar index above which hi_bar_data applies.
+    ''' The bar index above which hi_bar_data applies.
     ''' </summary>
     Public Const LOAD_IND As Integer = 10
 
@@ -346,8 +345,8 @@ Module ColSRC
         txt_to_val(buf, f, chk, 3)
         mat_s = (f(0) + 0.1)
         optc(9) = (f(1) + 0.1)
-        datf11(MAX_DATF) = f(2)
-        datf12(MAX_DATF) = f(2)
+        datf11(33) = f(2)
+        datf12(33) = f(2)
         optc(12) = (f(3) + 0.1)
 
         import = 1
@@ -365,7 +364,7 @@ Module ColSRC
             qe(1) = f(6)
             optc(15) = f(7) + 0.1
             buf = LineInput(2)
-            txt_to_val(buf, f, chk, Dn1 + 2)
+            txt_to_val(buf, f, chk, 17)
             fs_w = f(17)
             ' A zero first field means rectangular, with X and Y sizes and separate bar counts.
             ' Otherwise the section is circular, with one diameter and one count.
@@ -470,18 +469,18 @@ Module ColSRC
             End If
 
             buf = LineInput(2)
-            txt_to_val(buf, f, chk, Sn1max)
+            txt_to_val(buf, f, chk, 13)
             ' A positive value overrides the cover field of both bar rows, at a tenth.
             If (fs_w > 0.1) Then
                 f(12) = 0.1 * fs_w
             End If
-            optc(8) = f(Sn1max) + 0.1
+            optc(8) = f(13) + 0.1
             col_import_mat(datf11, dati11, qb, qy, qq, f)
             buf = LineInput(2)
             txt_to_val(buf, f, chk, 14)
             col_import_str(datf11, f, qe)
             buf = LineInput(2)
-            txt_to_val(buf, f, chk, Sn1max)
+            txt_to_val(buf, f, chk, 13)
             If (fs_w > 0.1) Then
                 f(12) = 0.1 * fs_w
             End If
@@ -653,7 +652,7 @@ Module ColSRC
         datf(36) = Math.Abs(f1(6))
         datf(37) = Math.Abs(f1(7))
         datf(38) = Math.Abs(f1(8))
-        datf(Rn) = Math.Abs(f1(9))
+        datf(39) = Math.Abs(f1(9))
 
     End Sub
 
@@ -736,7 +735,7 @@ Module ColSRC
                 FilePut(1, resf2(j, i))
             Next i
         Next j
-        For j = 0 To LOAD_IND
+        For j = 0 To 10
             ipb = kei_mat(j)
             FilePut(1, ipb)
         Next j
@@ -825,7 +824,7 @@ Module ColSRC
             Next i
         Next j
 
-        For j = 0 To LOAD_IND
+        For j = 0 To 10
             FileGet(1, ipb)
             kei_mat(j) = ipb
         Next j
@@ -893,13 +892,13 @@ Module ColSRC
             Exit Function
         End If
         If (snow_case = 0) Then
-            If (opt(LOAD_IND) <> 1) Then
+            If (opt(10) <> 1) Then
                 i = col_150_gen(datf12, datf2, dati12, dati2, resf2, opt, ud, kei_mat, maxmq, 1, sqd)
             Else
                 i = col_150_base(datf12, datf2, dati12, dati2, resf2, opt, ud, kei_mat)
             End If
         Else
-            If (opt(LOAD_IND) <> 1) Then
+            If (opt(10) <> 1) Then
                 i = col_150_snow(datf12, datf2, dati12, dati2, resf2, opt, ud, kei_mat, maxmq)
             Else
                 i = col_150_base_snow(datf12, datf2, dati12, dati2, resf2, opt, ud, kei_mat)
@@ -914,7 +913,7 @@ Module ColSRC
         If (snow_case = 0) Then
             For j = 0 To 1
                 If (dati11((j * 7) + 4)) = 1 Then
-                    If (opt(LOAD_IND) <> 1) Then
+                    If (opt(10) <> 1) Then
                         resf1(j, 6) = (resf1(j, 11) + resf2(j, 11)) / datf11(j * 15 + 11)
                     Else
                         resf1(j, 6) = 2.0 * resf1(j, 11) / datf11(j * 15 + 11)
@@ -926,7 +925,7 @@ Module ColSRC
 
                     ' Only a bottom checked by col_150_gen gets the same sQd and its own ratio; a
                     ' non-embedded base keeps its own slot layout in resf2.
-                    If ((opt(LOAD_IND) <> 1) And resf2(j, 31) > 0.001) Then
+                    If ((opt(10) <> 1) And resf2(j, 31) > 0.001) Then
                         resf2(j, 6) = resf1(j, 6)
                         resf2(j, 26) = resf2(j, 6) / resf2(j, 31)
                     End If
@@ -958,7 +957,7 @@ Module ColSRC
                         resf1(j, 27) = resf1(j, 7) / resf1(j, 32)
                     End If
 
-                    If ((opt(LOAD_IND) <> 1) And resf2(j, 32) > 0.001) Then
+                    If ((opt(10) <> 1) And resf2(j, 32) > 0.001) Then
                         resf2(j, 7) = resf1(j, 7)
                         resf2(j, 27) = resf2(j, 7) / resf2(j, 32)
                     End If
@@ -1152,8 +1151,8 @@ Module ColSRC
             ' Unless opt(3) is set, the short-term moment is taken at the column face by
             ' subtracting seismic shear × face length: 50 - 20 × 0.3 = 44. Math.Abs keeps the
             ' result positive if the correction overshoots.
-            If (opt(3) = 0 And datf1(j * 15 + Sn1max) > EP) Then
-                wk0(j, 4) = Math.Abs(wk0(j, 4) - wk0(j, 6) * datf1(j * 15 + Sn1max))
+            If (opt(3) = 0 And datf1(j * 15 + 13) > EP) Then
+                wk0(j, 4) = Math.Abs(wk0(j, 4) - wk0(j, 6) * datf1(j * 15 + 13))
             End If
 
 
@@ -1200,7 +1199,7 @@ Module ColSRC
         Next j
         ' Only the bottom of an embedded base (opt(10) = 2) runs the embedment check, which may
         ' lower the steel's short-term moment using the top shear in sqd.
-        If (nBase = 1 And opt(LOAD_IND) = 2) Then
+        If (nBase = 1 And opt(10) = 2) Then
 
             For j = 0 To 1
                 If ud(j) <> -1 Then col_154(j, datf1, datf2, dati2, opt, resf, kei_mat, stresshc, sqd(j))
@@ -1312,11 +1311,11 @@ Module ColSRC
             For i = 0 To 1
                 ' Short-term ratios for NS+ (i = 0) and NS- (i = 1). With calc_opt1 = 1 the term
                 ' for the other direction's moment is added, so the sum is held to 1.
-                If resf(j, Sn1max + i) + resf(j, 20 + i) > EP Then
-                    resf(j, 23 + i) = resf(j, 4) / (resf(j, Sn1max + i) + resf(j, 20 + i))
+                If resf(j, 13 + i) + resf(j, 20 + i) > EP Then
+                    resf(j, 23 + i) = resf(j, 4) / (resf(j, 13 + i) + resf(j, 20 + i))
 
-                    If (calc_opt1 = 1 And (resf(j, MAX_DATF + i) + resf(j, 35 + i)) > EP) Then
-                        resf(j, 23 + i) += wk0(j, 7) / (resf(j, MAX_DATF + i) + resf(j, 35 + i))
+                    If (calc_opt1 = 1 And (resf(j, 33 + i) + resf(j, 35 + i)) > EP) Then
+                        resf(j, 23 + i) += wk0(j, 7) / (resf(j, 33 + i) + resf(j, 35 + i))
                     End If
 
                 Else
@@ -1446,8 +1445,8 @@ Module ColSRC
             wk0(j, 5) = datf1(j * 15 + 7)
             wk0(j, 6) = datf1(j * 15 + 8)
 
-            If (opt(3) = 0 And datf1(j * 15 + Sn1max) > EP) Then
-                wk0(j, 4) = Math.Abs(wk0(j, 4) - wk0(j, 6) * datf1(j * 15 + Sn1max))
+            If (opt(3) = 0 And datf1(j * 15 + 13) > EP) Then
+                wk0(j, 4) = Math.Abs(wk0(j, 4) - wk0(j, 6) * datf1(j * 15 + 13))
             End If
             If j = 0 Then
                 opts = 1
@@ -1644,13 +1643,13 @@ Module ColSRC
         resf(xy, 8) = stress_a(0) * sigy / 1.5
         resf(xy, 9) = stress_a(0) * sigy
 
-        resf(xy, LOAD_IND) = 0.01 * stress_a(3) * sigy / 1.5
+        resf(xy, 10) = 0.01 * stress_a(3) * sigy / 1.5
         resf(xy, 11) = 0.01 * stress_a(3) * sigy
 
         ' For snow, the long-term slots take short-term values.
         If (snow_case > 0) Then
             resf(xy, 8) *= 1.5
-            resf(xy, LOAD_IND) *= 1.5
+            resf(xy, 10) *= 1.5
         End If
 
         wk = 0.01 * (stress_d(0) - 2.0 * stress_d(3)) * stress_d(2)
@@ -1825,12 +1824,12 @@ Module ColSRC
                 If (col_method(j, opt(4)) = 0) Then
                     If (maxq > resf(j, 16)) Then
                         If maxq < (resf(j, 16) + resf(j, 8)) Then
-                            resf(j, 12) = resf(j, LOAD_IND) * (1.0 - (maxq - resf(j, 16)) / resf(j, 8))
+                            resf(j, 12) = resf(j, 10) * (1.0 - (maxq - resf(j, 16)) / resf(j, 8))
                         End If
                     ElseIf maxq < 0.0 And -maxq > resf(j, 15) Then
                         maxq = -maxq
                         If maxq < (resf(j, 15) + resf(j, 8)) Then
-                            resf(j, 12) = resf(j, LOAD_IND) * (1.0 - (maxq - resf(j, 15)) / resf(j, 8))
+                            resf(j, 12) = resf(j, 10) * (1.0 - (maxq - resf(j, 15)) / resf(j, 8))
                         End If
                     Else
                         bmu = 0.0
@@ -1848,7 +1847,7 @@ Module ColSRC
 
 
                         resf(j, 17) = bmu
-                        resf(j, 12) = resf(j, LOAD_IND)
+                        resf(j, 12) = resf(j, 10)
 
                     End If
 
@@ -1906,12 +1905,12 @@ Module ColSRC
                     If (col_method(j, opt(4)) = 0) Then
                         If (maxq > resf(j, 19)) Then
                             If maxq < (resf(j, 19) + resf(j, 9)) Then
-                                resf(j, Sn1max + i) = resf(j, 11) * (1.0 - (maxq - resf(j, 19)) / resf(j, 9))
+                                resf(j, 13 + i) = resf(j, 11) * (1.0 - (maxq - resf(j, 19)) / resf(j, 9))
                             End If
                         ElseIf maxq < 0.0 And -maxq > resf(j, 18) Then
                             maxq = -maxq
                             If maxq < (resf(j, 18) + resf(j, 9)) Then
-                                resf(j, Sn1max + i) = resf(j, 11) * (1.0 - (maxq - resf(j, 18)) / resf(j, 9))
+                                resf(j, 13 + i) = resf(j, 11) * (1.0 - (maxq - resf(j, 18)) / resf(j, 9))
                             End If
                         Else
                             bmu = 0.0
@@ -1928,7 +1927,7 @@ Module ColSRC
                             End If
 
                             resf(j, 20 + i) = bmu
-                            resf(j, Sn1max + i) = resf(j, 11)
+                            resf(j, 13 + i) = resf(j, 11)
 
                         End If
 
@@ -1990,12 +1989,12 @@ Module ColSRC
                     If (col_method(xyn, opt(4)) = 0) Then
                         If (maxq > resf(xyn, 19)) Then
                             If maxq < (resf(xyn, 19) + resf(xyn, 9)) Then
-                                resf(j, MAX_DATF + i) = resf(xyn, 11) * (1.0 - (maxq - resf(xyn, 19)) / resf(xyn, 9))
+                                resf(j, 33 + i) = resf(xyn, 11) * (1.0 - (maxq - resf(xyn, 19)) / resf(xyn, 9))
                             End If
                         ElseIf maxq < 0.0 And -maxq > resf(xyn, 18) Then
                             maxq = -maxq
                             If maxq < (resf(xyn, 18) + resf(xyn, 9)) Then
-                                resf(j, MAX_DATF + i) = resf(xyn, 11) * (1.0 - (maxq - resf(xyn, 18)) / resf(xyn, 9))
+                                resf(j, 33 + i) = resf(xyn, 11) * (1.0 - (maxq - resf(xyn, 18)) / resf(xyn, 9))
                             End If
                         Else
                             bmu = 0.0
@@ -2012,7 +2011,7 @@ Module ColSRC
                             End If
 
                             resf(j, 35 + i) = bmu
-                            resf(j, MAX_DATF + i) = resf(xyn, 11)
+                            resf(j, 33 + i) = resf(xyn, 11)
                         End If
                     Else
 
@@ -2234,14 +2233,14 @@ Module ColSRC
                     bnt = wk1(j, 1)
                     ' Hoop ratio pw = hoops × bar area / (width × spacing / 10). 2 hoops of 0.71
                     ' at 100 on a width of 60 give 1.42 / 600 ≈ 0.0024, printed as 0.24 %.
-                    resf(j, Dn1maxOld) = dati1(7 * j + 1) * bar_s / (0.1 * bnc * dati1(7 * j + 2))
+                    resf(j, 29) = dati1(7 * j + 1) * bar_s / (0.1 * bnc * dati1(7 * j + 2))
                 Else
                     bnc = Math.Sqrt(PI * wk1(j, 1) * wk1(j, 1) / 4.0)
                     bnt = bnc
-                    resf(j, Dn1maxOld) = dati1(7 * j + 1) * bar_s / (0.1 * bnc * dati1(7 * j + 2))
+                    resf(j, 29) = dati1(7 * j + 1) * bar_s / (0.1 * bnc * dati1(7 * j + 2))
                 End If
 
-                Call col_rqa(bnc, bnt, wk1(j, 2), fa(j), fst(1), qc, resf(j, Dn1maxOld), qo)
+                Call col_rqa(bnc, bnt, wk1(j, 2), fa(j), fst(1), qc, resf(j, 29), qo)
 
                 ' A zero capacity leaves slot 27 as it was, while slot 32 always takes the new
                 ' value; col_150 divides by 32 only above 0.001.
@@ -2296,7 +2295,7 @@ Module ColSRC
             opt(j) = opt0(j)
         Next j
         opt(9) = opt(11)
-        opt(LOAD_IND) = opt(12)
+        opt(10) = opt(12)
         For j = 0 To 1
             For i = 0 To Rn
                 resf(j, i) = 0
@@ -2335,7 +2334,7 @@ Module ColSRC
                 cdt = 3
             ElseIf (datf1(9) < EP Or datf1(24) < EP) Then
                 cdt = 4
-            ElseIf (datf1(LOAD_IND) < EP Or datf1(25) < EP) Then
+            ElseIf (datf1(10) < EP Or datf1(25) < EP) Then
                 cdt = 5
             ElseIf (opt(9) <= 0) Then
                 cdt = 6
@@ -2390,8 +2389,8 @@ Module ColSRC
             ' Slot 6 holds QL + QE here, and the face correction subtracts QE × face length
             ' directly.
             wk0(j, 6) = datf1(j * 15 + 7) + datf1(j * 15 + 8)
-            If (opt(3) = 0 And datf1(j * 15 + Sn1max) > EP) Then
-                wk0(j, 4) = Math.Abs(wk0(j, 4) - datf1(j * 15 + 8) * datf1(j * 15 + Sn1max))
+            If (opt(3) = 0 And datf1(j * 15 + 13) > EP) Then
+                wk0(j, 4) = Math.Abs(wk0(j, 4) - datf1(j * 15 + 8) * datf1(j * 15 + 13))
             End If
             If (j = 0) Then
                 opts = 1
@@ -2482,9 +2481,9 @@ Module ColSRC
                 Next i
 
                 resf0(j, 7) = resf(j, 6)
-                resf0(j, Sn1max) = resf(j, 32)
+                resf0(j, 13) = resf(j, 32)
                 resf0(j, 14) = resf(j, 34)
-                resf0(j, 20) = resf(j, MAX_DATF)
+                resf0(j, 20) = resf(j, 33)
                 resf0(j, 21) = resf(j, 35)
 
 
@@ -2492,8 +2491,8 @@ Module ColSRC
                     resf0(j, i) = resf(j, i + 5)
                 Next i
                 resf0(j, 27) = resf(j, 31)
-                If (resf(j, MAX_DATF) > resf(j, 35)) Then
-                    resf0(j, 28) = resf(j, MAX_DATF)
+                If (resf(j, 33) > resf(j, 35)) Then
+                    resf0(j, 28) = resf(j, 33)
                 Else
                     resf0(j, 28) = resf(j, 35)
                 End If
@@ -2576,7 +2575,7 @@ Module ColSRC
             opt(j) = opt0(j)
         Next j
         opt(9) = opt(11)
-        opt(LOAD_IND) = opt(12)
+        opt(10) = opt(12)
 
         For j = 0 To 1
             For i = 0 To Rn
@@ -2602,8 +2601,8 @@ Module ColSRC
             wk0(j, 4) = datf1(j * 15 + 5) + datf1(j * 15 + 6)
             wk0(j, 5) = datf1(j * 15 + 7)
             wk0(j, 6) = datf1(j * 15 + 7) + datf1(j * 15 + 8)
-            If (opt(3) = 0 And datf1(j * 15 + Sn1max) > EP) Then
-                wk0(j, 4) = Math.Abs(wk0(j, 4) - datf1(j * 15 + 8) * datf1(j * 15 + Sn1max))
+            If (opt(3) = 0 And datf1(j * 15 + 13) > EP) Then
+                wk0(j, 4) = Math.Abs(wk0(j, 4) - datf1(j * 15 + 8) * datf1(j * 15 + 13))
             End If
             If (j = 0) Then
                 opts = 1
@@ -2785,8 +2784,8 @@ Module ColSRC
 
         ' Bolt allowable tension is 0.75 of the bolt steel's strength, /1.5 for long-term; opt(10)
         ' holds the bolt material here.
-        fc(0) = 0.75 * stl_f(opt(LOAD_IND)) / 1.5
-        fc(1) = 0.75 * stl_f(opt(LOAD_IND))
+        fc(0) = 0.75 * stl_f(opt(10)) / 1.5
+        fc(1) = 0.75 * stl_f(opt(10))
 
         ' Total anchor bolt area. One bolt of diameter opt(9) is π·d²/400, and bolts sit on the
         ' perimeter with corners counted once. Three per side in both directions gives 2 × 6 - 4 =
@@ -2800,17 +2799,17 @@ Module ColSRC
             fc(0) = fc(1)
         End If
 
-        ' Base capacities are stored in blocks of LOAD_IND slots, long-term at offset 0 and
+        ' Base capacities are stored in blocks of 10 slots, long-term at offset 0 and
         ' short-term at offset 10. Within a block: 7 bolt tension, 8 plate bearing, 9 bar tension,
         ' 10 concrete outside the plate, 11 and 14 axial force and moment at the peak found by
         ' col_nm, 12 bolt moment, 13 bar moment. col_base_rm reads them back by the same offsets.
         For j = 0 To 1
             If (ud(j) <> -1) Then
                 For i = 0 To 1
-                    resf(j, 7 + i * LOAD_IND) = pptc * fc(i)
+                    resf(j, 7 + i * 10) = pptc * fc(i)
                     ' Bolt moment: a quarter of the bolt group's tension times the bolt spacing,
                     ' scaled by 0.01.
-                    resf(j, 12 + i * LOAD_IND) = 0.01 * pptc * fc(i) * datf1(j * 15 + LOAD_IND) / 4.0
+                    resf(j, 12 + i * 10) = 0.01 * pptc * fc(i) * datf1(j * 15 + 10) / 4.0
                 Next i
             End If
         Next j
@@ -2822,7 +2821,7 @@ Module ColSRC
         For j = 0 To 1
             If (ud(j) <> -1) Then
                 For i = 0 To 1
-                    resf(j, 8 + i * LOAD_IND) = 0.001 * wkb * fa(i)
+                    resf(j, 8 + i * 10) = 0.001 * wkb * fa(i)
                 Next i
             End If
         Next j
@@ -2885,8 +2884,8 @@ Module ColSRC
                     kmax = 0
                 End If
                 For i = 0 To kmax
-                    resf(j, 9 + i * LOAD_IND) = 0.001 * anct * fs(i)
-                    resf(j, LOAD_IND + i * LOAD_IND) = 0.001 * (anc - wkb) * fa(i) * (1.0 - 15.0 * pa(j))
+                    resf(j, 9 + i * 10) = 0.001 * anct * fs(i)
+                    resf(j, 10 + i * 10) = 0.001 * (anc - wkb) * fa(i) * (1.0 - 15.0 * pa(j))
                     cn0 = 0.0
                     cm0 = 0.0
                     xn = 0.3
@@ -2906,10 +2905,10 @@ Module ColSRC
                         cm0 = cm
                         xn += 0.01
                     Loop
-                    resf(j, 11 + i * LOAD_IND) = cn
-                    resf(j, 14 + i * LOAD_IND) = cm
+                    resf(j, 11 + i * 10) = cn
+                    resf(j, 14 + i * 10) = cm
                     ' Bar moment = tensile bar ratio × Ac × (D - 2dt) × fs, scaled by 0.00001.
-                    resf(j, Sn1max + i * LOAD_IND) = 0.00001 * anc * wk1(j, 3) * (wk1(j, 1) - 2.0 * wk1(j, 2)) * fs(i)
+                    resf(j, 13 + i * 10) = 0.00001 * anc * wk1(j, 3) * (wk1(j, 1) - 2.0 * wk1(j, 2)) * fs(i)
                 Next i
             End If
         Next j
@@ -2951,7 +2950,7 @@ Module ColSRC
                     ' in 32 and 33, NS- in 34 and 35.
                     If (i = 1) Then
                         resf(j, 32) = smy
-                        resf(j, MAX_DATF) = rmy
+                        resf(j, 33) = rmy
                     ElseIf (i = 2) Then
                         resf(j, 34) = smy
                         resf(j, 35) = rmy
@@ -3093,7 +3092,7 @@ Module ColSRC
         ' At a side column (dati2(4 + xy) = 1), bearing is also capped by what two hoop legs at
         ' spacing opt(13) resist per unit width.
         If dati2((4 + xy)) = 1 Then
-            wws = 2.0 * w * wkk(fss) / (0.1 * opt(Sn1max)) / cjx
+            wws = 2.0 * w * wkk(fss) / (0.1 * opt(13)) / cjx
             If (wwk(fss) > wws) Then wwk(fss) = wws
         End If
 
@@ -3125,10 +3124,10 @@ Module ColSRC
         End If
 
         ' The steel's short-term moment is only ever lowered here, never raised.
-        If (rmu2s < resf(xy, LOAD_IND + fss)) Then
+        If (rmu2s < resf(xy, 10 + fss)) Then
             Call col_bma(w1, btb, f(fss), wkd(fss), sigwp(fss), wka(fss), 0.0, fwh)
-            If (fwh + rmu2s < resf(xy, LOAD_IND + fss)) Then
-                resf(xy, LOAD_IND + fss) = fwh + rmu2s
+            If (fwh + rmu2s < resf(xy, 10 + fss)) Then
+                resf(xy, 10 + fss) = fwh + rmu2s
             End If
         End If
 
@@ -3154,15 +3153,15 @@ Module ColSRC
         End If
         ' k selects the long-term (0) or short-term (1) block written by col_152_base. Load cases
         ' 1 and 2 both read the short-term block.
-        nt_b = resf(xy, k * LOAD_IND + 7)
-        nc_p = resf(xy, k * LOAD_IND + 8)
+        nt_b = resf(xy, k * 10 + 7)
+        nc_p = resf(xy, k * 10 + 8)
         Dim m_r As Single
-        Dim nt_r As Single = resf(xy, k * LOAD_IND + 9)
-        nc_c = resf(xy, k * LOAD_IND + LOAD_IND)
-        n_bal = resf(xy, k * LOAD_IND + 11)
-        m_b = resf(xy, k * LOAD_IND + 12)
-        m_r = resf(xy, k * LOAD_IND + Sn1max)
-        m_bal = resf(xy, k * LOAD_IND + 14)
+        Dim nt_r As Single = resf(xy, k * 10 + 9)
+        nc_c = resf(xy, k * 10 + 10)
+        n_bal = resf(xy, k * 10 + 11)
+        m_b = resf(xy, k * 10 + 12)
+        m_r = resf(xy, k * 10 + 13)
+        m_bal = resf(xy, k * 10 + 14)
 
         Dim wn, eta, wp As Single
         If (nd < -nt_r - nt_b) Then
@@ -3873,7 +3872,7 @@ Module ColSRC
             If (ud(i) >= 0) Then
                 buf(i) = Format(dati11(7 * i + 1), "0") & "-" & qc
                 buf(i) = buf(i) & "@" & Format(dati11(7 * i + 2), "###")
-                num_out_22(100.0 * resf1(i, Dn1maxOld), buf(2 + i))
+                num_out_22(100.0 * resf1(i, 29), buf(2 + i))
             Else
                 buf(i) = ""
                 buf(2 + i) = ""
@@ -4044,7 +4043,7 @@ Module ColSRC
                     buf(i) = "(" & qc & ")"
                 End If
                 ' A non-embedded base has no bottom sQd ratio, so the cell stays blank.
-                If (opt(LOAD_IND) <> 1) Then
+                If (opt(10) <> 1) Then
                     num_out_22(resf2(i, 26), qc)
                     buf(2 + i) = ""
                     If (qc <> "") Then
@@ -4077,12 +4076,12 @@ Module ColSRC
             pr_print5(g, ft1, 28, 1, "(検定比)", 15, buf(0), 23, buf(2), 31, buf(1), 39, buf(3))
             s = 1
             buf(0) = "柱脚の指定："
-            If (opt(LOAD_IND) = 0) Then
+            If (opt(10) = 0) Then
                 buf(0) = buf(0) & "なし"
                 pr_print1(g, ft1, pp(s), 48, buf(0))
                 s = s + 1
             Else
-                If opt(LOAD_IND) = 1 Then
+                If opt(10) = 1 Then
                     buf(0) = buf(0) + "非埋込み型"
                 Else
                     buf(0) = buf(0) + "埋込み型"
@@ -4107,7 +4106,7 @@ Module ColSRC
 
                 pr_print1(g, ft1, pp(s), 50, buf(0) & buf(1) + buf(1))
 
-                If (opt(LOAD_IND) = 2) Then
+                If (opt(10) = 2) Then
                     buf(0) = "中柱・外柱の別"
                     For i = 0 To 1
                         If (dati2(4 + i) = 0) Then
@@ -4121,15 +4120,15 @@ Module ColSRC
                     num_out_60(10.0 * datf11(34), buf(1))
                     pr_print1(g, ft1, pp(s), 50, buf(0) + buf(1))
                     buf(0) = "HOOP筋の間隔  "
-                    num_out_60(opt(Sn1max) + 0.1, buf(1))
+                    num_out_60(opt(13) + 0.1, buf(1))
                     pr_print1(g, ft1, pp(s), 50, buf(0) & buf(1))
 
                 End If
                 s = s + 1
             End If
             For i = 0 To 1
-                num_out_22(datf11(i * 15 + Sn1max), buf(i))
-                num_out_22(datf12(i * 15 + Sn1max), buf(2 + i))
+                num_out_22(datf11(i * 15 + 13), buf(i))
+                num_out_22(datf12(i * 15 + 13), buf(2 + i))
             Next i
             pr_print1(g, ft1, pp(s), 48, "フェイス長")
             pr_print2(g, ft1, pp(s), 50, "X方向", 58, "柱頭：" + buf(0))
