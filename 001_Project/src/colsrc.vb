@@ -31,9 +31,10 @@ Module ColSRC
     Public Const DATA_BYTE As Integer = 1250
 
     ''' <summary>
-    ''' The bar index above which hi_bar_data applies.
+    ''' Last index of the standard bar sizes (D10 to D41); a hoop size above it is row
+    ''' bar_use_s - MAX_STD_BAR of hi_bar_data.
     ''' </summary>
-    Public Const LOAD_IND As Integer = 10
+    Public Const MAX_STD_BAR As Integer = 10
 
     Public con_use As Single
     Public con_mat As Integer
@@ -2194,20 +2195,20 @@ Module ColSRC
             bar_i = 11
         End If
 
-        ' Hoop sizes above LOAD_IND select row bar_use_s - 10 of hi_bar_data; others use the
-        ' normal tables, with R sizes from index 11.
-        If (bar_use_s > LOAD_IND) Then
-            bar_s = hi_bar_data(bar_use_s - LOAD_IND, 1)
+        ' Hoop sizes above MAX_STD_BAR select row bar_use_s - MAX_STD_BAR of hi_bar_data; others
+        ' use the normal tables, with R sizes from index 11.
+        If (bar_use_s > MAX_STD_BAR) Then
+            bar_s = hi_bar_data(bar_use_s - MAX_STD_BAR, 1)
         Else
             bar_s = bar_at(bar_i + bar_use_s)
         End If
 
         ' From here qc holds the hoop's allowable tensile stress.
-        If bar_use_s > LOAD_IND Then
+        If bar_use_s > MAX_STD_BAR Then
             If unit_si = 0 Or unit_conv = 0 Then
-                qc = hi_bar_data(bar_use_s - LOAD_IND, 3)
+                qc = hi_bar_data(bar_use_s - MAX_STD_BAR, 3)
             Else
-                qc = 10.0 * hi_bar_data(bar_use_s - LOAD_IND, 3)
+                qc = 10.0 * hi_bar_data(bar_use_s - MAX_STD_BAR, 3)
             End If
 
         ElseIf user_mat = 0 Then
@@ -3053,18 +3054,18 @@ Module ColSRC
             i0 = 11
         End If
 
-        If (bar_use_s > LOAD_IND) Then
-            w = hi_bar_data(bar_use_s - LOAD_IND, 1)
+        If (bar_use_s > MAX_STD_BAR) Then
+            w = hi_bar_data(bar_use_s - MAX_STD_BAR, 1)
         Else
             w = bar_at(i0 + bar_use_s)
         End If
 
         wkk(0) = 1950
-        If (bar_use_s > LOAD_IND) Then
+        If (bar_use_s > MAX_STD_BAR) Then
             If (unit_si = 0 Or unit_conv = 0) Then
-                wkk(1) = hi_bar_data(bar_use_s - LOAD_IND, 3)
+                wkk(1) = hi_bar_data(bar_use_s - MAX_STD_BAR, 3)
             Else
-                wkk(1) = 10.0 * hi_bar_data(bar_use_s - LOAD_IND, 3)
+                wkk(1) = 10.0 * hi_bar_data(bar_use_s - MAX_STD_BAR, 3)
             End If
         Else
             If (unit_si = 0 Or unit_conv = 0) Then
@@ -3650,8 +3651,8 @@ Module ColSRC
             i0 = 11
         End If
 
-        If (bar_use_s > LOAD_IND) Then
-            bar_s = hi_bar_data(bar_use_s - LOAD_IND, 0)
+        If (bar_use_s > MAX_STD_BAR) Then
+            bar_s = hi_bar_data(bar_use_s - MAX_STD_BAR, 0)
         Else
             bar_s = gbar(i0 + bar_use_s)
         End If
@@ -3770,7 +3771,7 @@ Module ColSRC
             End If
         End If
         buf(1) = ", 主筋：" & qc
-        If (opt(7) > LOAD_IND) Then
+        If (opt(7) > MAX_STD_BAR) Then
             qc = "高強度筋"
         ElseIf (bar_maru(4) = 0) Then
             qc = bar_m_c(kei_mat(opt(7)))
@@ -3860,8 +3861,8 @@ Module ColSRC
         End If
 
 
-        If (opt(7) > LOAD_IND) Then
-            qc = hi_bar_name(opt(7) - LOAD_IND)
+        If (opt(7) > MAX_STD_BAR) Then
+            qc = hi_bar_name(opt(7) - MAX_STD_BAR)
         ElseIf (bar_maru(4) = 0) Then
             qc = bar_d_c(opt(7))
         Else

@@ -119,7 +119,7 @@ Partial Public Class frmMain
         Next
 
         Dim k As Integer
-        For k = 0 To 10
+        For k = 0 To MAX_STD_BAR
             ' bar_maru picks a table half: 0 uses bar_d_c(0..10), otherwise bar_d_c(11..21).
             ' opt(6) and opt(7) store the SelectedIndex, so the item order must stay fixed.
             If bar_maru(3) = 0 Then

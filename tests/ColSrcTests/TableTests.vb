@@ -138,7 +138,7 @@ Public Class TableTests
         hi_bar_list = 1
         hi_bar_name = {"", "KH785"}
         hi_bar_data = New Single(1, 3) {{0, 0, 0, 0}, {11, 0.785, 0, 5900}}
-        opt(7) = LOAD_IND + 1
+        opt(7) = MAX_STD_BAR + 1
         Check()
         ' pw = 2 × 0.785 / 800、短期の RC せん断耐力 0.001 × 80 × 72.5 × 7/8 × (11.1 + 0.5 × 5900 × pw)
         Assert.Equal(0.0019625, r1(0, 29), 5)
@@ -149,7 +149,7 @@ Public Class TableTests
         Check()
         Dim m As Single = r2(0, 11)
         hi_bar_data = New Single(1, 3) {{0, 0, 0, 0}, {11, 0.71, 0, 3000}}
-        opt(7) = LOAD_IND + 1
+        opt(7) = MAX_STD_BAR + 1
         Check()
         Assert.Equal(m, r2(0, 11))
     End Sub
