@@ -463,7 +463,7 @@ Public Class frmMain
                 strKind = "概要書の作成"
             ElseIf nIdx = 3 Then
                 strKind = "Building Editor/W"
-            ElseIf nIdx = 4 Then
+            ElseIf nIdx = FOLDER_INDEX Then
                 strKind = ""
             End If
             ' データ名の表示
@@ -720,7 +720,6 @@ Public Class frmMain
                 Result = NativeMethods.SHFileOperation(shFileOp)
             Catch ex As Exception
                 ShowWarning("ファイルの削除に失敗しました")
-                ' After the warning the exception is rethrown, so it still leaves this handler.
                 Throw
             End Try
 
@@ -921,23 +920,17 @@ Public Class frmMain
 #End Region
 
     Private Sub LinkBldEdit_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkBldEdit.LinkClicked
-        Dim nProduct As Integer = 0
-
-        RunExe(nProduct, "")
+        RunExe(0, "")
 
     End Sub
 
     Private Sub LinkBldXml_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkBldXml.LinkClicked
-        Dim nProduct As Integer = 1
-
-        RunExe(nProduct, "")
+        RunExe(1, "")
 
     End Sub
 
     Private Sub LinkChartCnv_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkChartCnv.LinkClicked
-        Dim nProduct As Integer = 2
-
-        RunExe(nProduct, "")
+        RunExe(2, "")
 
     End Sub
 
