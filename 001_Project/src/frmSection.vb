@@ -1,12 +1,10 @@
 Imports VB = Microsoft.VisualBasic
 Public Class frmSection
     Private Sub frmSection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim stmp As String
         ' Only a direction whose stored first value exceeds 0.1 is editable; otherwise its box is
         ' blank and disabled, so OK keeps its values unchanged.
         If svf1(0) > 0.1 Then
-            stmp = float_to_str(svf1(0), 0) + "*" + float_to_str(svf1(1), 0) + "*" + float_to_str(svf1(2), 0) + "*" + float_to_str(svf1(3), 0)
-            txtShape0.Text = stmp
+            txtShape0.Text = float_to_str(svf1(0), 0) + "*" + float_to_str(svf1(1), 0) + "*" + float_to_str(svf1(2), 0) + "*" + float_to_str(svf1(3), 0)
             txtShape0.Enabled = True
         Else
             txtShape0.Text = ""
@@ -14,8 +12,7 @@ Public Class frmSection
         End If
 
         If svf2(0) > 0.1 Then
-            stmp = float_to_str(svf2(0), 0) + "*" + float_to_str(svf2(1), 0) + "*" + float_to_str(svf2(2), 0) + "*" + float_to_str(svf2(3), 0)
-            txtShape1.Text = stmp
+            txtShape1.Text = float_to_str(svf2(0), 0) + "*" + float_to_str(svf2(1), 0) + "*" + float_to_str(svf2(2), 0) + "*" + float_to_str(svf2(3), 0)
             txtShape1.Enabled = True
         Else
             txtShape1.Text = ""

@@ -330,7 +330,6 @@ Public Class frmMain
 
     Private Function GetShortPath(ByVal PathName As String) As String
         Dim ret As String
-        Dim strTemp As String
 
         ' Only paths under My Documents are shortened. With strMyDoc "C:\Docs\Mine", the path
         ' "C:\Docs\Mine\Proj" shows as "C:\...\Proj"; the folder itself is shown in full.
@@ -338,8 +337,7 @@ Public Class frmMain
             If PathName = strMyDoc Then
                 ret = PathName
             Else
-                strTemp = strMyDoc.Substring(0, 3) & "..."
-                ret = PathName.Replace(strMyDoc, strTemp)
+                ret = PathName.Replace(strMyDoc, strMyDoc.Substring(0, 3) & "...")
             End If
         Else
             ret = PathName
